@@ -142,6 +142,6 @@ Public Class frmMain
     End Sub
 
     Private Sub menuAboutus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menuAboutus.Click
-        AboutBox.Show()
+        abouts.Show()
     End Sub
 End Class

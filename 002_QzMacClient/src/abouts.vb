@@ -1,5 +1,5 @@
 Public Class abouts
-    Dim sys As New sys()
+    Dim sys As New RegistrationUtils()
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.OK

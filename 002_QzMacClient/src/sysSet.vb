@@ -2,7 +2,7 @@ Public Class sysSet
 
     Dim accdb As New AccDB
 
-    Dim sys As New sys
+    Dim sys As New RegistrationUtils
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click
         Me.Close()
