@@ -77,7 +77,7 @@ Public Class Service1
     '获取当前执行目录函数加"\"
     Public Function AppPath() As String
         Dim myapp As String = System.Reflection.Assembly.GetEntryAssembly.Location
-        Dim mypath As Array = Split(myapp, "\")
+        Dim mypath As Array = Split(myapp, IO.Path.DirectorySeparatorChar)
         myapp = Left(myapp, Len(myapp) - Len(mypath(UBound(mypath))))
         Return myapp
     End Function
