@@ -27,9 +27,10 @@ Public Module OwnProcess
         Dim start As New ProcessStartInfo("mono", IO.Path.Combine(Folder, "QzMacTests.exe") & " " & className & " " & method) With {.UseShellExecute = False, .RedirectStandardError = True, .WorkingDirectory = Folder}
         start.EnvironmentVariables("MONO_IOMAP") = "all"
         Using child As Process = Process.Start(start)
-            Dim failure As String = child.StandardError.ReadToEnd()
+            Dim failure As Threading.Tasks.Task(Of String) = child.StandardError.ReadToEndAsync()
+            If Not child.WaitForExit(60000) Then child.Kill()
             child.WaitForExit()
-            Assert.True(child.ExitCode = 0, failure)
+            Assert.True(child.ExitCode = 0, failure.Result)
         End Using
     End Sub
 
@@ -54,7 +55,7 @@ Public Module OwnProcess
             AddHandler closer.Tick, Sub()
                                         For Each open As Form In Application.OpenForms
                                             If open.GetType().Name = "MessageBoxForm" Then
-                                                said = CStr(open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(open))
+                                                said = If(CStr(open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(open)), "")
                                                 open.Close()
                                                 Exit For
                                             End If

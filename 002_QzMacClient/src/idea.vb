@@ -32,9 +32,7 @@ Public Class Idea
         Try
             strByte = hex2byte(System.Text.Encoding.Default.GetBytes(strMi))
             enByte = IdeaEncrypt(byteKey, strByte, False)
-            str = (System.Text.Encoding.Default.GetString(enByte))
-            Dim l As int32 = str.Length
-            str = str.Substring(0, l - 6)
+            str = System.Text.Encoding.Default.GetString(enByte, 0, enByte.Length - enByte(enByte.Length - 1))
         Catch ex As Exception
             Return ""
         End Try
@@ -434,7 +432,7 @@ Public Class Idea
     ''' <param name="flag">加解密标志</param>
     Public Function IdeaEncrypt(ByVal idea_key() As Byte, ByVal idea_data() As Byte, ByVal flag As Boolean) As Byte()
         Dim Key() As Byte = Me.ByteDataFormat(idea_key, 16)
-        Dim bytes() As Byte = Me.ByteDataFormat(idea_data, 8)
+        Dim bytes() As Byte = If(flag, Me.ByteDataFormat(idea_data, 8), idea_data)
         Dim len As Int32 = bytes.Length
         Dim cnum As Int32 = Int(len / 8)
 
