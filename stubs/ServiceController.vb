@@ -20,17 +20,22 @@ Namespace Global.System.ServiceProcess
         Private stopSent As Boolean
         Private cached As ServiceControllerStatus = 0
 
-        Public Shared Function GetServices() As ServiceController()
-            Dim services As New List(Of ServiceController)
+        ''' <summary>The installed services in the order of services.txt: name and exe.</summary>
+        Private Shared Function Installed() As List(Of KeyValuePair(Of String, String))
+            Dim services As New List(Of KeyValuePair(Of String, String))
             For Each line As String In IO.File.ReadAllLines(IO.Path.Combine(Folder, "services.txt"))
-                If line.IndexOf("=") > 0 Then services.Add(New ServiceController With {.ServiceName = line.Substring(0, line.IndexOf("=")).Trim()})
+                If line.IndexOf("=") > 0 Then services.Add(New KeyValuePair(Of String, String)(line.Substring(0, line.IndexOf("=")).Trim(), line.Substring(line.IndexOf("=") + 1).Trim()))
             Next
-            Return services.ToArray()
+            Return services
+        End Function
+
+        Public Shared Function GetServices() As ServiceController()
+            Return Installed().Select(Function(service) New ServiceController With {.ServiceName = service.Key}).ToArray()
         End Function
 
         Private Function Exe() As String
-            For Each line As String In IO.File.ReadAllLines(IO.Path.Combine(Folder, "services.txt"))
-                If line.IndexOf("=") > 0 AndAlso String.Equals(line.Substring(0, line.IndexOf("=")).Trim(), ServiceName, StringComparison.OrdinalIgnoreCase) Then Return IO.Path.Combine(Folder, line.Substring(line.IndexOf("=") + 1).Trim())
+            For Each service As KeyValuePair(Of String, String) In Installed()
+                If String.Equals(service.Key, ServiceName, StringComparison.OrdinalIgnoreCase) Then Return IO.Path.Combine(Folder, service.Value)
             Next
             Throw New InvalidOperationException("Service " & ServiceName & " was not found.")
         End Function

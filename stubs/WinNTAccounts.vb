@@ -16,6 +16,11 @@ Module WinNTAccounts
         Return New WinNTGroup(names(1))
     End Function
 
+    ''' <summary>Whether an account name is this one; account names ignore case.</summary>
+    Private Function Named(ByVal name As String) As Predicate(Of String)
+        Return Function(m) String.Equals(m, name, StringComparison.OrdinalIgnoreCase)
+    End Function
+
     ''' <summary>The account store as read from accounts.txt; Save writes it back.</summary>
     Friend Class WinNTStore
         Private Shared ReadOnly StoreFile As String = IO.Path.Combine(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().Location), "accounts.txt")
@@ -51,7 +56,7 @@ Module WinNTAccounts
 
         Public Sub CheckUser(ByVal user As String)
             For Each group As String In Groups
-                If Members(group).Exists(Function(m) String.Equals(m, user, StringComparison.OrdinalIgnoreCase)) Then Exit Sub
+                If Members(group).Exists(Named(user)) Then Exit Sub
             Next
             Throw New InvalidOperationException("The user name could not be found: " & user)
         End Sub
@@ -83,9 +88,9 @@ Module WinNTAccounts
             Dim store As New WinNTStore
             store.CheckUser(name)
             For Each group As String In store.Groups
-                store.Members(group).RemoveAll(Function(m) String.Equals(m, name, StringComparison.OrdinalIgnoreCase))
+                store.Members(group).RemoveAll(Named(name))
             Next
-            store.Disabled.RemoveAll(Function(m) String.Equals(m, name, StringComparison.OrdinalIgnoreCase))
+            store.Disabled.RemoveAll(Named(name))
             store.Save()
         End Sub
     End Class
@@ -112,14 +117,14 @@ Module WinNTAccounts
             Dim store As New WinNTStore
             Dim user As String = UserName(userPath)
             store.CheckUser(user)
-            If store.GroupMembers(Name).Exists(Function(m) String.Equals(m, user, StringComparison.OrdinalIgnoreCase)) Then Throw New InvalidOperationException("The account is already a member of " & Name)
+            If store.GroupMembers(Name).Exists(Named(user)) Then Throw New InvalidOperationException("The account is already a member of " & Name)
             store.GroupMembers(Name).Add(user)
             store.Save()
         End Sub
 
         Public Sub Remove(ByVal userPath As String)
             Dim store As New WinNTStore
-            If store.GroupMembers(Name).RemoveAll(Function(m) String.Equals(m, UserName(userPath), StringComparison.OrdinalIgnoreCase)) = 0 Then Throw New InvalidOperationException("The account is not a member of " & Name)
+            If store.GroupMembers(Name).RemoveAll(Named(UserName(userPath))) = 0 Then Throw New InvalidOperationException("The account is not a member of " & Name)
             store.Save()
         End Sub
 
@@ -138,12 +143,12 @@ Module WinNTAccounts
             Name = userName
             Dim store As New WinNTStore
             store.CheckUser(userName)
-            If store.Disabled.Contains(userName) Then UserFlags = 2
+            If store.Disabled.Exists(Named(userName)) Then UserFlags = 2
         End Sub
 
         Public Sub SetInfo()
             Dim store As New WinNTStore
-            store.Disabled.RemoveAll(Function(m) String.Equals(m, Name, StringComparison.OrdinalIgnoreCase))
+            store.Disabled.RemoveAll(Named(Name))
             If (UserFlags And 2) = 2 Then store.Disabled.Add(Name)
             store.Save()
         End Sub
