@@ -78,6 +78,7 @@ Public Class frmMain
     End Sub
 
     Private Sub menExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menExit.Click
+        NotifyIcon1.Visible = False
         End
     End Sub
 
@@ -109,6 +110,7 @@ Public Class frmMain
     End Sub
 
     Private Sub lmeExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lmeExit.Click
+        NotifyIcon1.Visible = False
         End
     End Sub
 
