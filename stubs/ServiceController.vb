@@ -3,7 +3,8 @@
 ''' off Windows. Compiled into the control window there, in place of System.ServiceProcess. The
 ''' installed services are the lines "name=exe" of services.txt beside the program. Start runs the
 ''' exe with Debian's mono-service, whose lock file (the exe's name with .lock) holds its pid; Stop
-''' sends that pid SIGTERM, so that the service's OnStop runs.
+''' sends that pid SIGTERM, so that the service's OnStop runs. As on Windows, Start throws while the
+''' service runs and Stop while it doesn't.
 ''' </summary>
 Namespace Global.System.ServiceProcess
 
@@ -71,14 +72,16 @@ Namespace Global.System.ServiceProcess
 
         Public Sub Start()
             Dim lockFile As String = IO.Path.ChangeExtension(Exe(), ".lock")
+            If Pid() <> 0 Then Throw New InvalidOperationException("Service " & ServiceName & " is already running.")
             ' mono-service refuses to start while a lock file is left from a process that has ended.
-            If Pid() = 0 Then IO.File.Delete(lockFile)
+            IO.File.Delete(lockFile)
             Dim run As New ProcessStartInfo("mono-service", "-l:" & lockFile & " -d:" & Folder & " " & Exe()) With {.UseShellExecute = False}
             run.EnvironmentVariables("MONO_IOMAP") = "all"
             Process.Start(run).WaitForExit()
         End Sub
 
         Public Sub [Stop]()
+            If Pid() = 0 Then Throw New InvalidOperationException("Service " & ServiceName & " is not started.")
             Process.Start("kill", "-TERM " & Pid()).WaitForExit()
             stopSent = True
         End Sub

@@ -21,11 +21,21 @@ Public Class ControlWindowTests
             WaitFor(Function() label.Text = "状态：已停止")
             Assert.Equal("状态：已停止", label.Text)
             AssertButtons(main, False)
+            ' Clicked again before a tick shows the change, start and stop are refused with a message.
+            Dim lockFile As String = IO.Path.Combine(Folder, "QzMACService.lock")
+            Member(main, "Timer1").Enabled = False
             Member(main, "btnStart").PerformClick()
+            WaitFor(Function() IO.File.Exists(lockFile) AndAlso IO.File.ReadAllText(lockFile).Trim() <> "")
+            Assert.EndsWith("is already running.", AnswerMessageBox(Sub() Member(main, "menStart").PerformClick()))
+            Member(main, "Timer1").Enabled = True
             WaitFor(Function() label.Text = "状态：已启动")
             Assert.Equal("状态：已启动", label.Text)
             AssertButtons(main, True)
+            Member(main, "Timer1").Enabled = False
             Member(main, "btnStop").PerformClick()
+            WaitFor(Function() Not IO.File.Exists(lockFile))
+            Assert.EndsWith("is not started.", AnswerMessageBox(Sub() Member(main, "lmeStop").PerformClick()))
+            Member(main, "Timer1").Enabled = True
             WaitFor(Function() label.Text = "状态：已停止")
             Assert.Equal("状态：已停止", label.Text)
             AssertButtons(main, False)

@@ -16,8 +16,13 @@ Public Class frmMain
         Return False
     End Function
     Private Sub btnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.Click
-        ' Start returns without waiting, so the buttons only change on a later tick.
-        svrCtrl.Start()
+        ' Start returns without waiting, so the buttons only change on a later tick; a click before
+        ' it, or a refusal of the Service Control Manager, is reported.
+        Try
+            svrCtrl.Start()
+        Catch ex As InvalidOperationException
+            MsgBox(ex.Message)
+        End Try
     End Sub
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -36,7 +41,11 @@ Public Class frmMain
     End Sub
 
     Private Sub btnStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStop.Click
-        svrCtrl.Stop()
+        Try
+            svrCtrl.Stop()
+        Catch ex As InvalidOperationException
+            MsgBox(ex.Message)
+        End Try
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
@@ -64,16 +73,23 @@ Public Class frmMain
                 If menStart.Enabled = True Then menStart.Enabled = Not True
                 If lmeStop.Enabled = Not True Then lmeStop.Enabled = True
                 If lmeStart.Enabled = True Then lmeStart.Enabled = Not True
-            ' While a change is pending, both buttons are disabled. Menu and tray items keep their
-            ' previous state.
+            ' While a change is pending, the buttons, menu and tray items are all disabled.
             Case ServiceProcess.ServiceControllerStatus.StartPending
                 labStat.Text = "状态：正在启动"
                 If btnStop.Enabled = True Then btnStop.Enabled = Not True
                 If btnStart.Enabled = True Then btnStart.Enabled = Not True
+                If menStop.Enabled = True Then menStop.Enabled = Not True
+                If menStart.Enabled = True Then menStart.Enabled = Not True
+                If lmeStop.Enabled = True Then lmeStop.Enabled = Not True
+                If lmeStart.Enabled = True Then lmeStart.Enabled = Not True
             Case ServiceProcess.ServiceControllerStatus.StopPending
                 labStat.Text = "状态：正在停止"
                 If btnStop.Enabled = True Then btnStop.Enabled = Not True
                 If btnStart.Enabled = True Then btnStart.Enabled = Not True
+                If menStop.Enabled = True Then menStop.Enabled = Not True
+                If menStart.Enabled = True Then menStart.Enabled = Not True
+                If lmeStop.Enabled = True Then lmeStop.Enabled = Not True
+                If lmeStart.Enabled = True Then lmeStart.Enabled = Not True
         End Select
     End Sub
 
@@ -84,20 +100,33 @@ Public Class frmMain
 
     Private Sub menMin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menMin.Click
         Me.Hide()
+        lmeMin.Enabled = Not True
+        lmeback.Enabled = True
     End Sub
 
     Private Sub menStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menStart.Click
-        svrCtrl.Start()
+        Try
+            svrCtrl.Start()
+        Catch ex As InvalidOperationException
+            MsgBox(ex.Message)
+        End Try
     End Sub
 
     Private Sub menStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menStop.Click
-        svrCtrl.Stop()
+        Try
+            svrCtrl.Stop()
+        Catch ex As InvalidOperationException
+            MsgBox(ex.Message)
+        End Try
     End Sub
 
     Private Sub NotifyIcon1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseClick
         ' Only the left button restores the window. The right button opens ContextMenuStrip1.
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Me.Show()
+            Me.WindowState = FormWindowState.Normal
+            lmeMin.Enabled = True
+            lmeback.Enabled = Not True
         End If
     End Sub
 
@@ -115,15 +144,24 @@ Public Class frmMain
     End Sub
 
     Private Sub lmeStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lmeStop.Click
-        svrCtrl.Stop()
+        Try
+            svrCtrl.Stop()
+        Catch ex As InvalidOperationException
+            MsgBox(ex.Message)
+        End Try
     End Sub
 
     Private Sub lmeStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lmeStart.Click
-        svrCtrl.Start()
+        Try
+            svrCtrl.Start()
+        Catch ex As InvalidOperationException
+            MsgBox(ex.Message)
+        End Try
     End Sub
 
     Private Sub lmeback_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lmeback.Click
         Me.Show()
+        Me.WindowState = FormWindowState.Normal
         lmeMin.Enabled = True
         lmeback.Enabled = Not True
     End Sub

@@ -34,6 +34,8 @@ Public Class frmSetting
         If txtPass.Text.ToString.Length <> 32 Then
             iniSet.INIWrite(iniUrl, "System", "Pass", md5(txtPass.Text.ToString, wei._32位密码))
             txtPass.Text = iniSet.INIRead(iniUrl, "System", "Pass")
+        Else
+            iniSet.INIWrite(iniUrl, "System", "Pass", txtPass.Text)
         End If
 
         iniSet.INIWrite(iniUrl, "System", "Port", txtPort.Text)
@@ -42,6 +44,8 @@ Public Class frmSetting
         If Len(txtUserPass.Text.ToString) <> 32 Then
             iniSet.INIWrite(iniUrl, "Web", "Pass", md5(txtUserPass.Text.ToString, wei._32位密码))
             txtUserPass.Text = iniSet.INIRead(iniUrl, "Web", "Pass")
+        Else
+            iniSet.INIWrite(iniUrl, "Web", "Pass", txtUserPass.Text)
         End If
         '组用户
         iniSet.INIWrite(iniUrl, "MacGroupUser", "gu_txtUsers", Replace(Me.gu_txtUsers.Text, Chr(13) & Chr(10), "@"))
