@@ -7,7 +7,7 @@ Public Class StartedService
     Public ReadOnly Port As Integer
     Public Pid As Integer
 
-    Public Sub New(ByVal action As String)
+    Public Sub New(ByVal action As String, Optional ByVal watch As Boolean = True)
         IO.Directory.CreateDirectory(IO.Path.Combine(Folder, "dat"))
         IO.Directory.CreateDirectory(IO.Path.Combine(Folder, "log"))
         IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "QzMACService.exe"), IO.Path.Combine(Folder, "QzMACService.exe"))
@@ -17,12 +17,12 @@ Public Class StartedService
         Port = CType(free.LocalEndpoint, Net.IPEndPoint).Port
         free.Stop()
         IO.File.WriteAllText(IO.Path.Combine(Folder, "QzSys.ini"), "[System]" & vbLf & "Pass=" & Pass & vbLf & "Port=" & Port & vbLf &
-            "[MacGroupUser]" & vbLf & "gu_chkUse=True" & vbLf & "gu_txtUsers=Administrators@" & vbLf & action & "=True" & vbLf)
+            "[MacGroupUser]" & vbLf & "gu_chkUse=" & watch & vbLf & "gu_txtUsers=Administrators@" & vbLf & action & "=True" & vbLf)
         Store = "Administrators=Administrator" & vbLf & "Users=Administrator,alice,bob" & vbLf & "Guests=Guest" & vbLf & ":disabled=Guest" & vbLf
         Dim start As New ProcessStartInfo("mono-service", "-l:svc.lock -d:" & Folder & " QzMACService.exe") With {.UseShellExecute = False, .WorkingDirectory = Folder}
         start.EnvironmentVariables("MONO_IOMAP") = "all"
         Process.Start(start).WaitForExit()
-        ' The probe is a whole handshake: a connection that sends nothing holds the listener.
+        ' The probe is a whole handshake.
         For i As Integer = 1 To 100
             Try
                 Ask(Pass & "|QZ|Hello|QZ|x<End;>")
@@ -96,7 +96,16 @@ Public Class ServiceProtocolTests
 
     <Fact>
     Public Sub HandshakeAnswersHello()
-        Assert.StartsWith("1|QZ|你好！127.0.0.1:", service.Ask(Pass & "|QZ|Hello|QZ|x<End;>"))
+        ' A client that sends nothing holds neither the listener nor, once it closes, its socket.
+        Using silent As New Net.Sockets.TcpClient("127.0.0.1", service.Port)
+            Assert.StartsWith("1|QZ|你好！127.0.0.1:", service.Ask(Pass & "|QZ|Hello|QZ|x<End;>"))
+        End Using
+        Dim closeWait As Func(Of Integer) = Function() IO.File.ReadAllLines("/proc/net/tcp").Select(Function(line) line.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)).Count(Function(fields) fields(1).EndsWith(":" & service.Port.ToString("X4")) AndAlso fields(3) = "08")
+        For i As Integer = 1 To 50
+            If closeWait() = 0 Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal(0, closeWait())
     End Sub
 
     <Fact>
@@ -127,6 +136,15 @@ Public Class ServiceWatchTests
             service.Store = service.Store.Replace("Guests=Guest" & vbLf, "")
             Assert.Equal("1|QZ|!系统组[,Guests,]被删除" & vbCrLf, service.Ask(Ask))
             Assert.Equal("1|QZ|系统用户正常", service.Ask(Ask))
+            ' A member replaced in a group of the same size, the others reordered; in a protected group the new one is acted on.
+            service.Store = service.Store.Replace("Users=Administrator,alice,bob", "Users=bob,carol,Administrator")
+            Assert.Equal("1|QZ|!系统组{Users}用户(,alice,)变更为(,carol,)" & vbCrLf, service.Ask(Ask))
+            service.Store = service.Store.Replace("Administrators=Administrator", "Administrators=bob")
+            Assert.Equal("1|QZ|!系统组{Administrators}的用户|Administrator|变更为(bob)" & vbCrLf & "!用户(bob)出现在保护组{Administrators}处于非保护用户，系统开启禁用帐号，已被禁用" & vbCrLf, service.Ask(Ask))
+            Assert.Contains(":disabled=Guest,bob", service.Store)
+        End Using
+        Using service As New StartedService("gu_chkDoneAcc", False)
+            Assert.Equal("1|QZ|无监控系统用户请求", service.Ask(Ask))
         End Using
     End Sub
 

@@ -95,6 +95,8 @@ Public Class Service1
     End Sub
     Public Sub AcceptCallback(ByVal ar As System.IAsyncResult)
         Dim listener As Socket = CType(ar.AsyncState, Socket)
+        '允许线程接受下一个连接
+        allDone.Set()
         '创建一个socket处理对象
         Dim workSocket As Socket = listener.EndAccept(ar)
         Dim state As New StateObject
@@ -111,6 +113,7 @@ Public Class Service1
         ' 读取数据
         Dim bytesRead As Integer = handler.EndReceive(ar)
         If Err.Number <> 0 Then
+            handler.Close()
             Exit Sub
         End If
         Dim Send_str As String = "" '给客户端发送的数据
@@ -171,8 +174,10 @@ Public Class Service1
                                 Else
                                     Send_str = "1|QZ|无监控系统用户请求"
                                 End If
-                                Send(handler, Send_str)
+                            Else
+                                Send_str = "1|QZ|无监控系统用户请求"
                             End If
+                            Send(handler, Send_str)
                         Else
                             Send_str = "1|QZ|系统错误，返回字符：" + command(1) + handler.RemoteEndPoint.ToString
                             Send(handler, Send_str)
@@ -181,6 +186,8 @@ Public Class Service1
             Else
                 handler.BeginReceive(state.buffer, 0, 10, SocketFlags.None, New AsyncCallback(AddressOf ReadCallback), state)
             End If
+        Else
+            handler.Close()
         End If
     End Sub
     Private Sub Send(ByVal handler As Socket, ByVal data As String)
@@ -413,14 +420,17 @@ Public Class Service1
                         If (UBound(userTmpUsers1) = UBound(userTmpUsers2)) Then
                             groupUsers2 = ""
                             For i = 0 To UBound(userTmpUsers1)
-                                If groupUsers2.IndexOf("," + userTmpUsers1(i) + ",") > -1 Then
+                                If ("," & userStrTmp4 & ",").IndexOf("," + userTmpUsers1(i) + ",") > -1 Then
                                     groupUsers1 = Replace(groupUsers1, "," + userTmpUsers1(i) + ",", ",", 1, -1, CompareMethod.Binary)
-                                    groupUsers2 += userTmpUsers1(i) & ","
+                                End If
+                                If ("," & userTmp2 & ",").IndexOf("," + userTmpUsers2(i) + ",") <= -1 Then
+                                    groupUsers2 += userTmpUsers2(i) & ","
                                 End If
                             Next
                             groupUsers2 = "," & groupUsers2
                             If groupUsers1 <> "," Then
                                 chkSysUser += "!系统组{" & tmpArray3(0) & "}用户(" & groupUsers1 & ")变更为(" & groupUsers2 & ")" & vbCrLf
+                                chkSysUser += DoneUserCha(tmpArray3(0), groupUsers2)
                             End If
                         End If
                     Else
@@ -440,6 +450,7 @@ Public Class Service1
                                 chkSysUser += DoneUserCha(tmpArray3(0), addedUsers)
                             Else
                                 chkSysUser += "!系统组{" & tmpArray3(0) & "}的用户|" & userTmp2 & "|变更为(" & userStrTmp4 & ")" & vbCrLf
+                                chkSysUser += DoneUserCha(tmpArray3(0), userStrTmp4)
                             End If
                         End If
                     End If
