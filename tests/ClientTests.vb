@@ -49,6 +49,9 @@ Public Class ClientTests
             settings.Show()
             Assert.Equal({"45", "o'neil", "8fe4c11451281c094a6578e6ddbf5eed", "5"}, {Member(settings, "txtSec").Text, Member(settings, "txtUser").Text, Member(settings, "txtUserPass").Text, Member(settings, "falNum").Text})
             Assert.Equal({True, True}, {Member(settings, "chkAuto").Checked, Member(settings, "usefalNum").Checked})
+            ' Closing the reader that loaded them closed its connection: the database is no longer open.
+            Dim openFiles As New ProcessStartInfo("ls", "-l /proc/" & Process.GetCurrentProcess().Id & "/fd") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+            Assert.DoesNotContain("qzmac.dat", Process.Start(openFiles).StandardOutput.ReadToEnd())
             Assert.Equal("配置保存成功，请重新启动软件!", AnswerMessageBox(Sub() Member(settings, "btnSave").PerformClick()))
         End Using
     End Sub

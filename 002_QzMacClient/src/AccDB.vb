@@ -19,14 +19,18 @@ Public Class AccDB
         cn = GetConn(Application.StartupPath & "\dat\qzmac.dat")
         cm = New OleDbCommand(sql, cn)
         cn.Open()
-        cm.ExecuteNonQuery()
-        cn.Close()
+        Try
+            cm.ExecuteNonQuery()
+        Finally
+            cn.Close()
+        End Try
         cm = Nothing
         cn = Nothing
     End Sub
 
     ''' <summary>
-    ''' The connection stays open after return because the reader reads through it.
+    ''' The connection stays open after return because the reader reads through it; closing the
+    ''' reader closes it.
     ''' </summary>
     Public Function GetDr(ByVal sql As String) As OleDbDataReader
         Dim cn As OleDbConnection
@@ -35,7 +39,7 @@ Public Class AccDB
         cm = New OleDbCommand(sql, cn)
         Dim dr As OleDbDataReader
         cn.Open()
-        dr = cm.ExecuteReader()
+        dr = cm.ExecuteReader(CommandBehavior.CloseConnection)
         Return dr
 
     End Function
