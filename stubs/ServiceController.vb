@@ -81,8 +81,9 @@ Namespace Global.System.ServiceProcess
         End Sub
 
         Public Sub [Stop]()
-            If Pid() = 0 Then Throw New InvalidOperationException("Service " & ServiceName & " is not started.")
-            Process.Start("kill", "-TERM " & Pid()).WaitForExit()
+            Dim id As Integer = Pid()
+            If id = 0 Then Throw New InvalidOperationException("Service " & ServiceName & " is not started.")
+            Process.Start("kill", "-TERM " & id).WaitForExit()
             stopSent = True
         End Sub
     End Class
