@@ -102,7 +102,7 @@ Public Class Service1
         Dim state As New StateObject
         state.workSocket = workSocket
         '开始从客户端接受数据。缓存buffer的大小是10.
-        workSocket.BeginReceive(state.buffer, 0, 10, SocketFlags.None, New AsyncCallback(AddressOf ReadCallback), state)
+        workSocket.BeginReceive(state.buffer, 0, StateObject.BufferSize, SocketFlags.None, New AsyncCallback(AddressOf ReadCallback), state)
     End Sub
     Public Sub ReadCallback(ByVal ar As System.IAsyncResult)
         On Error Resume Next
@@ -184,7 +184,7 @@ Public Class Service1
                         End If
                 End Select
             Else
-                handler.BeginReceive(state.buffer, 0, 10, SocketFlags.None, New AsyncCallback(AddressOf ReadCallback), state)
+                handler.BeginReceive(state.buffer, 0, StateObject.BufferSize, SocketFlags.None, New AsyncCallback(AddressOf ReadCallback), state)
             End If
         Else
             handler.Close()
