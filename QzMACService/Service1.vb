@@ -299,7 +299,7 @@ Public Class Service1
         End Try
     End Function
 
-    Private Function EndabelUser(ByVal UserName As String) As Boolean
+    Private Function DisableUser(ByVal UserName As String) As Boolean
         Try
             Dim ADUser As Object = GetObject("WinNT://" + sys.GetPcName() + "/" + UserName + ",user")
             ADUser.UserFlags = 2
@@ -490,7 +490,7 @@ Public Class Service1
                                         End If
                                         '系统开启禁用帐号
                                         If gu_chkDoneAcc = "True" Then
-                                            If EndabelUser(Users(j)) Then
+                                            If DisableUser(Users(j)) Then
                                                 DoneUserCha = DoneUserCha & "!用户(" & Users(j) & ")出现在保护组{" & GroupName & "}处于非保护用户，系统开启禁用帐号，已被禁用" & vbCrLf
                                             End If
                                         End If
@@ -512,7 +512,7 @@ Public Class Service1
                                 End If
                                 '系统开启禁用帐号
                                 If gu_chkDoneAcc = "True" Then
-                                    If EndabelUser(SafeUserStr) Then
+                                    If DisableUser(SafeUserStr) Then
                                         DoneUserCha = DoneUserCha & "!用户(" + SafeUserStr + ")出现在保护组{" + GroupName + "}处于非保护用户，系统开启禁用帐号，已被禁用" + vbCrLf
                                     End If
                                 End If
