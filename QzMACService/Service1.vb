@@ -141,7 +141,6 @@ Public Class Service1
                 oPass = command(0)      '提取密码部分
                 oCommand = command(1)   '提取命令部分
                 oPara = command(2)      '提取参数部分
-                Dim index = -1 '储存服务列表中要处理的服务索引
                 If oPass <> txtPass Then
                     Send_str = "0|QZ|拒绝连接，密码错误！"
                     Send(handler, Send_str)
