@@ -96,7 +96,7 @@ Public Class RegistrationUtils
                 If System.IO.File.Exists(path) Then
                     Dim fs As New System.IO.FileStream(path, System.IO.FileMode.Open)
                     Dim sr As New System.IO.StreamReader(fs)
-                    Dim str As String = sr.ReadToEnd().ToString
+                    Dim str As String = sr.ReadToEnd()
                     fs.Flush()
                     sr.Close()
                     fs.Close()

@@ -399,7 +399,7 @@ Public Class Idea
     Public Function encrypt(ByVal bytekey() As Byte, ByVal inputBytes() As Byte, ByVal flag As Boolean) As Byte()
         Dim enckey() As Integer
         Dim outbytes(7) As Byte
-        enckey = Me.get_subkey(CBool(flag), bytekey)
+        enckey = Me.get_subkey(flag, bytekey)
         encrypt(enckey, inputBytes, outbytes)
         Return outbytes
     End Function

@@ -31,8 +31,8 @@ Public Class frmSetting
     Dim iniUrl As String = System.Windows.Forms.Application.StartupPath & "\QzSys.ini"
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        If txtPass.Text.ToString.Length <> 32 Then
-            iniSet.INIWrite(iniUrl, "System", "Pass", md5(txtPass.Text.ToString, wei._32位密码))
+        If txtPass.Text.Length <> 32 Then
+            iniSet.INIWrite(iniUrl, "System", "Pass", md5(txtPass.Text, wei._32位密码))
             txtPass.Text = iniSet.INIRead(iniUrl, "System", "Pass")
         Else
             iniSet.INIWrite(iniUrl, "System", "Pass", txtPass.Text)
@@ -41,8 +41,8 @@ Public Class frmSetting
         iniSet.INIWrite(iniUrl, "System", "Port", txtPort.Text)
         iniSet.INIWrite(iniUrl, "Web", "User", txtUser.Text)
         iniSet.INIWrite(iniUrl, "System", "chkLog", Me.chkLog.Checked)
-        If Len(txtUserPass.Text.ToString) <> 32 Then
-            iniSet.INIWrite(iniUrl, "Web", "Pass", md5(txtUserPass.Text.ToString, wei._32位密码))
+        If Len(txtUserPass.Text) <> 32 Then
+            iniSet.INIWrite(iniUrl, "Web", "Pass", md5(txtUserPass.Text, wei._32位密码))
             txtUserPass.Text = iniSet.INIRead(iniUrl, "Web", "Pass")
         Else
             iniSet.INIWrite(iniUrl, "Web", "Pass", txtUserPass.Text)
