@@ -48,7 +48,7 @@ Public Class frmSetting
             iniSet.INIWrite(iniUrl, "Web", "Pass", txtUserPass.Text)
         End If
         '组用户
-        iniSet.INIWrite(iniUrl, "MacGroupUser", "gu_txtUsers", Replace(Me.gu_txtUsers.Text, Chr(13) & Chr(10), "@"))
+        iniSet.INIWrite(iniUrl, "MacGroupUser", "gu_txtUsers", Replace(Me.gu_txtUsers.Text, vbCrLf, "@"))
         iniSet.INIWrite(iniUrl, "MacGroupUser", "gu_chkUse", Me.gu_chkUse.Checked)
         iniSet.INIWrite(iniUrl, "MacGroupUser", "gu_chkDel", Me.gu_chkDel.Checked)
         iniSet.INIWrite(iniUrl, "MacGroupUser", "gu_chkDoneAcc", Me.gu_chkDoneAcc.Checked)
@@ -78,7 +78,7 @@ Public Class frmSetting
         gu_chkGuests.Checked = iniSet.INIRead(iniUrl, "MacGroupUser", "gu_chkGuests")
         gu_chkUse.Checked = iniSet.INIRead(iniUrl, "MacGroupUser", "gu_chkUse")
         gu_chkDel.Checked = iniSet.INIRead(iniUrl, "MacGroupUser", "gu_chkDel")
-        gu_txtUsers.Text = Replace(iniSet.INIRead(iniUrl, "MacGroupUser", "gu_txtUsers"), "@", (Chr(13) & Chr(10)))
+        gu_txtUsers.Text = Replace(iniSet.INIRead(iniUrl, "MacGroupUser", "gu_txtUsers"), "@", vbCrLf)
 
         '信息
         iis_chkUse.Checked = iniSet.INIRead(iniUrl, "MacIIS", "iis_chkUse")
@@ -111,14 +111,14 @@ Public Class frmSetting
             Exit Sub
         End If
         '将处理后的记录处理为含@的字符串
-        Me.gu_txtUsers.Text = Replace(Me.gu_txtUsers.Text, Chr(13) & Chr(10), "@")
+        Me.gu_txtUsers.Text = Replace(Me.gu_txtUsers.Text, vbCrLf, "@")
         If Me.gu_txtUsers.Text = "" Then
             Me.gu_txtUsers.Text = Me.cbGroups.Text & "@"
         Else
             Me.gu_txtUsers.Text = Me.gu_txtUsers.Text & Me.cbGroups.Text & "@"
         End If
         '将处理后的记录处理为显示形式
-        Me.gu_txtUsers.Text = Replace(Me.gu_txtUsers.Text, "@", (Chr(13) & Chr(10)))
+        Me.gu_txtUsers.Text = Replace(Me.gu_txtUsers.Text, "@", vbCrLf)
     End Sub
 
     Private Sub btnguClean_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnguClean.Click
