@@ -187,11 +187,9 @@ Public Class Idea
     End Function
 
     Public Function fuToZH(ByVal a As Int32) As Int32
-        Dim isYou As Boolean = False
         a = 0 - a
         Dim viewer() As Int32 = {a}
         Dim bitsaa As BitArray = New BitArray(viewer)
-        Dim bs As String = Me.BitArrayTostring(bitsaa)
         bitsaa(bitsaa.Length - 1) = True
         Dim mi As Int32 = 0
         For c As Int32 = 0 To bitsaa.Length - 2
@@ -206,11 +204,8 @@ Public Class Idea
         Dim viewer() As Int32 = {a}
         Dim bitsaa As BitArray = New BitArray(viewer)
         Dim len As Int32 = bitsaa.Length
-        Dim lent As Int64 = count
 
         Dim bitsl As BitArray = New BitArray(len - count)
-        Dim bs As String = Me.BitArrayTostring(bitsaa)
-        Dim isYou As Boolean = False
         bitsaa(bitsaa.Length - 1) = True
         For i As Int32 = 0 To bitsl.Length - 1
             If (i + count = len - 1) And (a > 0) Then
