@@ -151,13 +151,13 @@ Public Class Idea
     End Function
 
     Public Function intTurnTruncateInt(ByVal a As Int64, ByVal bitLen As Int32) As Int32
-        Dim isYou As Boolean = False
+        Dim isNegative As Boolean = False
         If (a < 2147483647) Then
             Dim intMAX() As Int32 = {CInt(a)}
             Dim bits As BitArray = New BitArray(intMAX)
             Dim mi As Int32 = 0
             If bitLen <= bits.Length And bits(bitLen - 1) Then
-                isYou = True
+                isNegative = True
                 bits.Not()
             End If
             For i As Int32 = 0 To bitLen - 2
@@ -165,7 +165,7 @@ Public Class Idea
                     mi += Math.Pow(2, i)
                 End If
             Next
-            If isYou Then
+            If isNegative Then
                 mi = 0 - mi - 1
             End If
             Return mi
@@ -173,7 +173,7 @@ Public Class Idea
             Dim intMAX() As Int32 = {CInt(a And 2147483647)}
             Dim bits As BitArray = New BitArray(intMAX)
             Dim mi As Int32 = 0
-            isYou = True
+            isNegative = True
             bits.Not()
             For i As Int32 = 0 To bitLen - 2
                 If bits(i) Then
