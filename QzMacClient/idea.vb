@@ -152,7 +152,7 @@ Public Class Idea
 
     Public Function intTurnTruncateInt(ByVal a As Int64, ByVal bitLen As Int32) As Int32
         Dim isNegative As Boolean = False
-        If (a < 2147483647) Then
+        If (a < Int32.MaxValue) Then
             Dim intMAX() As Int32 = {CInt(a)}
             Dim bits As BitArray = New BitArray(intMAX)
             Dim mi As Int32 = 0
@@ -170,7 +170,7 @@ Public Class Idea
             End If
             Return mi
         Else
-            Dim intMAX() As Int32 = {CInt(a And 2147483647)}
+            Dim intMAX() As Int32 = {CInt(a And Int32.MaxValue)}
             Dim bits As BitArray = New BitArray(intMAX)
             Dim mi As Int32 = 0
             isNegative = True
