@@ -47,16 +47,16 @@ Public Class Idea
         Dim uncrypt_key(51) As Integer
 
         'A1
-        num1 = fun_a(key(x))
+        num1 = mulInverse(key(x))
         x += 1
         'B2
-        num2 = fun_b(key(x))
+        num2 = addInverse(key(x))
         x += 1
         'B3
-        num3 = fun_b(key(x))
+        num3 = addInverse(key(x))
         x += 1
         'A4
-        num4 = fun_a(key(x))
+        num4 = mulInverse(key(x))
         x += 1
         k -= 1
         uncrypt_key(k) = num4
@@ -77,13 +77,13 @@ Public Class Idea
             k -= 1
             uncrypt_key(k) = num1
 
-            num1 = fun_a(key(x))
+            num1 = mulInverse(key(x))
             x += 1
-            num2 = fun_b(key(x))
+            num2 = addInverse(key(x))
             x += 1
-            num3 = fun_b(key(x))
+            num3 = addInverse(key(x))
             x += 1
-            num4 = fun_a(key(x))
+            num4 = mulInverse(key(x))
             x += 1
             k -= 1
             uncrypt_key(k) = num4
@@ -104,13 +104,13 @@ Public Class Idea
         k -= 1
         uncrypt_key(k) = num1
 
-        num1 = fun_a(key(x))
+        num1 = mulInverse(key(x))
         x += 1
-        num2 = fun_b(key(x))
+        num2 = addInverse(key(x))
         x += 1
-        num3 = fun_b(key(x))
+        num3 = addInverse(key(x))
         x += 1
-        num4 = fun_a(key(x))
+        num4 = mulInverse(key(x))
         k -= 1
         uncrypt_key(k) = num4
         k -= 1
@@ -122,7 +122,7 @@ Public Class Idea
         Return uncrypt_key
     End Function
 
-    Public Function fun_b(ByVal b As Integer) As Integer
+    Public Function addInverse(ByVal b As Integer) As Integer
         'ffff 1111 1111 1111 1111
         Return (0 - Convert.ToInt64(b)) And Convert.ToInt32("ffff", 16)
     End Function
@@ -248,7 +248,7 @@ Public Class Idea
         Return str
     End Function
 
-    Public Function fun_a(ByVal a As Integer) As Integer
+    Public Function mulInverse(ByVal a As Integer) As Integer
         If a < 2 Then
             Return a
         End If
