@@ -15,14 +15,28 @@ Public Class frmMain
         Next
         Return False
     End Function
-    Private Sub btnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.Click
-        ' Start returns without waiting, so the buttons only change on a later tick; a click before
-        ' it, or a refusal of the Service Control Manager, is reported.
+    ''' <summary>
+    ''' Start returns without waiting, so the buttons only change on a later tick; a click before
+    ''' it, or a refusal of the Service Control Manager, is reported.
+    ''' </summary>
+    Private Sub StartService()
         Try
             svrCtrl.Start()
         Catch ex As InvalidOperationException
             MsgBox(ex.Message)
         End Try
+    End Sub
+
+    ''' <summary>A refusal of the Service Control Manager is reported.</summary>
+    Private Sub StopService()
+        Try
+            svrCtrl.Stop()
+        Catch ex As InvalidOperationException
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+    Private Sub btnStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStart.Click
+        StartService()
     End Sub
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -41,11 +55,7 @@ Public Class frmMain
     End Sub
 
     Private Sub btnStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStop.Click
-        Try
-            svrCtrl.Stop()
-        Catch ex As InvalidOperationException
-            MsgBox(ex.Message)
-        End Try
+        StopService()
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
@@ -105,19 +115,11 @@ Public Class frmMain
     End Sub
 
     Private Sub menStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menStart.Click
-        Try
-            svrCtrl.Start()
-        Catch ex As InvalidOperationException
-            MsgBox(ex.Message)
-        End Try
+        StartService()
     End Sub
 
     Private Sub menStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menStop.Click
-        Try
-            svrCtrl.Stop()
-        Catch ex As InvalidOperationException
-            MsgBox(ex.Message)
-        End Try
+        StopService()
     End Sub
 
     Private Sub NotifyIcon1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseClick
@@ -144,19 +146,11 @@ Public Class frmMain
     End Sub
 
     Private Sub lmeStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lmeStop.Click
-        Try
-            svrCtrl.Stop()
-        Catch ex As InvalidOperationException
-            MsgBox(ex.Message)
-        End Try
+        StopService()
     End Sub
 
     Private Sub lmeStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lmeStart.Click
-        Try
-            svrCtrl.Start()
-        Catch ex As InvalidOperationException
-            MsgBox(ex.Message)
-        End Try
+        StartService()
     End Sub
 
     Private Sub lmeback_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lmeback.Click
