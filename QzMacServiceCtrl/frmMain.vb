@@ -109,9 +109,7 @@ Public Class frmMain
     End Sub
 
     Private Sub menMin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menMin.Click
-        Me.Hide()
-        lmeMin.Enabled = Not True
-        lmeback.Enabled = True
+        lmeMin_Click(sender, e)
     End Sub
 
     Private Sub menStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles menStart.Click
@@ -125,10 +123,7 @@ Public Class frmMain
     Private Sub NotifyIcon1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles NotifyIcon1.MouseClick
         ' Only the left button restores the window. The right button opens ContextMenuStrip1.
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            Me.Show()
-            Me.WindowState = FormWindowState.Normal
-            lmeMin.Enabled = True
-            lmeback.Enabled = Not True
+            lmeback_Click(sender, e)
         End If
     End Sub
 
